@@ -1,0 +1,29 @@
+''' <summary>
+''' End cell, 150 by 40. RA gets a " t" suffix. Text1 is drawn as given.
+''' </summary>
+Public Class TableBD
+
+    Inherits System.Windows.Forms.UserControl
+
+    Public Text1 As String
+    Public RA As Decimal
+
+    Private g As Graphics
+
+    Private Rect1 As RectangleF
+    Private Rect2 As RectangleF
+
+    Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
+
+        g = Me.CreateGraphics
+
+        g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea iak
+
+        g.DrawLine(GrayPen, 50, 0, 50, 40) 'Línea vertical izquierda
+
+        g.DrawString(RA & " t", Font2, BlackBrush, Rect1, Format) 'a
+        g.DrawString(Text1, Font2, BlackBrush, Rect2, Format) 'b
+
+    End Sub
+
+End Class
