@@ -490,6 +490,10 @@ Module Module1
             SelTramo.Controls.Add(itm)
         End While
     End Sub
+    Public Sub Main()
+        LoadApplicationSettings()
+        Application.Run(New Form1)
+    End Sub
     Public Sub LoadApplicationSettings()
         Format.Alignment = StringAlignment.Center
         Format.LineAlignment = StringAlignment.Center
