@@ -110,10 +110,8 @@ Public Class Form1
         End If
         '  Cambia Punto por Coma
         If e.KeyChar = "." Then
-            ' The dot is swallowed and a comma is sent in its place. That comma comes back through
-            ' this handler, so the one-comma rule still applies to it.
-            e.Handled = True
-            SendKeys.Send(",")
+            ' The dot becomes a comma, so the one-comma rule below still applies to it.
+            e.KeyChar = ","c
         End If
         '  no deja teclear más de 1 coma
         If e.KeyChar = "," And InStr(sender.text, ",") > 0 Then
@@ -194,7 +192,7 @@ Public Class Form1
             If Index < 9 Then
                 SelTramo.Controls.Clear()
                 ' Cambiamos el nombre de los infinitivos
-                For x = Index + 1 To Tramos
+                For x = Index + 1 To Tramos - 1
                     SelectedTramo = Tabla1.Controls.Item(x)
                     PrevTramo = Tabla1.Controls.Item(x + 1)
                     SelectedTramo.Height = PrevTramo.Height
@@ -598,11 +596,11 @@ Public Class Form1
                 Path = ""
             End If
         End If
-        ' Characters are cut from the end until the path ends in "\". For example,
-        ' "C:\obras\viga.txt" becomes "C:\obras\".
+        ' Characters are cut from the end until the path ends in a directory separator. For
+        ' example, "C:\obras\viga.txt" becomes "C:\obras\".
         If Path <> "" Then
             Dim sep As String
-            While sep <> "\"
+            While sep <> IO.Path.DirectorySeparatorChar
                 Path = Microsoft.VisualBasic.Left(Path, Len(Path) - 1)
                 sep = Microsoft.VisualBasic.Right(Path, 1)
             End While
@@ -649,8 +647,7 @@ Public Class Form1
         End If
         '  Cambia Punto por Coma
         If e.KeyChar = "." Then
-            e.Handled = True
-            SendKeys.Send(",")
+            e.KeyChar = ","c
         End If
         '  no deja teclear más de 1 coma
         If e.KeyChar = "," And InStr(sender.Text, ",") > 0 Then

@@ -1,5 +1,13 @@
 Public Class Item
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
     Public CargaIndex As Byte
     Public aValue As Decimal
     Public bValue As Decimal
@@ -9,7 +17,7 @@ Public Class Item
     Dim Img1 As Image
     Dim Brush1 As Brush, Brush2 As Brush
     Dim g As Graphics
-    Dim Rect1 As RectangleF
+    Dim Rect1 As New RectangleF(0, 0, 42, 49)
     Dim Point1, Point2 As Integer
 
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
@@ -51,7 +59,7 @@ Public Class Item
         Img1 = Form1.DefInstance.ImageList3.Images(CargaIndex)
     End Sub
 
-    Private Sub Item_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Item_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         LeaveTextBoxHS()
         If SelItem IsNot Me Then
             If SelTramo Is Parent Then
@@ -64,7 +72,7 @@ Public Class Item
         End If
     End Sub
 
-    Private Sub Item_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Item_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         HideTextBoxSelection()
     End Sub
 

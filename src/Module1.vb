@@ -321,12 +321,12 @@ Module Module1
         Dim t As String
         Dim n As String
         Dim i As Integer
-        ' Drops a 4-character extension and walks back to the last "\", so FileName must be a full
-        ' path.
+        ' Drops a 4-character extension and walks back to the last directory separator, so FileName
+        ' must be a full path.
         t = Left(CStr(e.FileName), Len(e.FileName) - 4)
         i = Len(t) - 1
         n = ""
-        While CStr(t.Chars(i)) <> "\"
+        While CStr(t.Chars(i)) <> IO.Path.DirectorySeparatorChar
             n = n & CStr(t.Chars(i))
             i = i - 1
         End While

@@ -188,11 +188,11 @@ Partial Public Class Tabla
             For Each Prev In SelTramo.Controls
                 If Prev.Name.Chars(0) = "P" Then
                     Carga = SelTramo.Controls.IndexOf(Prev)
-                    ' Re-adding an existing child moves it to the end of the collection, so the
-                    ' run of point loads ends up behind the distributed ones. The loop stops
-                    ' because the new Q load is in the span.
+                    ' SendToBack moves a child to the end of the collection, so the run of point
+                    ' loads ends up behind the distributed ones. The loop stops because the new Q
+                    ' load is in the span.
                     Do While SelTramo.Controls.Item(Carga).Name.Chars(0) = "P"
-                        SelTramo.Controls.Add(SelTramo.Controls.Item(Carga))
+                        SelTramo.Controls.Item(Carga).SendToBack()
                     Loop
                     Exit For
                 End If

@@ -1,0 +1,90 @@
+Imports System.Reflection
+
+''' <summary>Starts the main window as Sub Main does and drives it the way a user does.</summary>
+Public MustInherit Class FormTest
+    Implements IDisposable
+
+    Protected ReadOnly f As Form1
+
+    Protected Sub New()
+        LoadApplicationSettings()
+        f = New Form1
+        f.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        f.Dispose()
+    End Sub
+
+    ''' <summary>Calls an event handler of the form or of a control, private ones included.</summary>
+    Protected Shared Sub Raise(target As Object, handler As String, Optional sender As Object = Nothing, Optional e As EventArgs = Nothing)
+        target.GetType().GetMethod(handler, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {If(sender, target), If(e, EventArgs.Empty)})
+    End Sub
+
+    ''' <summary>Presses the mouse on a control, which raises its MouseDown event.</summary>
+    Protected Shared Sub Press(c As Control)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+    End Sub
+
+    ''' <summary>Types into a box through its KeyPress handler, as the text box itself would.</summary>
+    Protected Sub Type(box As TextBox, keys As String, handler As Action(Of Object, KeyPressEventArgs))
+        For Each c As Char In keys
+            Dim e As New KeyPressEventArgs(c)
+            handler(box, e)
+            If Not e.Handled And c >= " "c Then box.Text &= e.KeyChar
+        Next
+    End Sub
+
+    Protected Sub SetSpans(n As Integer, ParamArray lengths() As Decimal)
+        f.ComboBox1.SelectedIndex = n - 1
+        For i As Integer = 0 To lengths.Length - 1
+            f.ListBox1.SelectedIndex = i
+            Raise(f, "ListBox1_DoubleClick")
+            f.TextBox1.Text = ""
+            Type(f.TextBox1, CStr(lengths(i)) & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Next
+    End Sub
+
+    ''' <summary>Adds load type 0 to 5 to the selected span with ToolBar1 and ToolBar2.</summary>
+    Protected Sub AddLoad(type As Integer)
+        Dim point As Boolean = type < 2
+        Raise(f, "ToolBar1_ButtonClick", f.ToolBar1, New ToolBarButtonClickEventArgs(f.ToolBar1.Buttons(If(point, 1, 0))))
+        Raise(f, "ToolBar2_ButtonClick", f.ToolBar2, New ToolBarButtonClickEventArgs(f.ToolBar2.Buttons(If(point, type, type - 2))))
+    End Sub
+
+    Protected Function Names(span As Integer) As String
+        Dim s As String = ""
+        For Each c As Control In f.Tabla1.Controls(span).Controls
+            s &= c.Name & " "
+        Next
+        Return Trim(s)
+    End Function
+
+    ''' <summary>Answers the next file dialog with a full path, as a user typing it and pressing Enter.</summary>
+    Protected Shared Sub AnswerFileDialog(path As String)
+        Dim answer As EventHandler = Nothing
+        answer = Sub(s, e)
+                     For Each d As Form In Application.OpenForms
+                         If d.AcceptButton IsNot Nothing Then
+                             RemoveHandler Application.Idle, answer
+                             For Each c As Control In AllControls(d)
+                                 If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = path
+                             Next
+                             d.AcceptButton.PerformClick()
+                             Exit For
+                         End If
+                     Next
+                 End Sub
+        AddHandler Application.Idle, answer
+    End Sub
+
+    Private Shared Iterator Function AllControls(c As Control) As IEnumerable(Of Control)
+        For Each child As Control In c.Controls
+            Yield child
+            For Each grandChild As Control In AllControls(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+End Class
