@@ -161,6 +161,7 @@ Public Class Form2
         Dim V, n, n3 As Integer
         Dim vr As Decimal
         n1 = 21
+        R(0) = 0 : R(21) = 0
 
         If VIzquierdo = B And Tramos > 1 Then
 
@@ -845,10 +846,8 @@ Sig2:
         End If
 
         If CStr(e.KeyChar) = "." Then
-            e.Handled = True
-            ' The sent comma comes back through this handler, so it is still refused when the box
-            ' already holds one.
-            SendKeys.Send(",")
+            ' The comma is still refused below when the box already holds one.
+            e.KeyChar = ","c
         End If
 
         If CStr(e.KeyChar) = "," And InStr(sender.text, ",") > 0 Then
@@ -939,9 +938,9 @@ Sig2:
             SA = SaveFileDialog.FileName
             Dim A As String
 
-            ' Trims characters until the name ends in a backslash, leaving the folder with its
-            ' trailing separator.
-            While Not A = "\"
+            ' Trims characters until the name ends in a directory separator, leaving the folder
+            ' with its trailing separator.
+            While Not A = IO.Path.DirectorySeparatorChar
                 SA = Microsoft.VisualBasic.Left(SA, Len(SA) - 1)
                 A = Microsoft.VisualBasic.Right(SA, 1)
             End While

@@ -2,7 +2,8 @@ Module GraphicB
     Dim g, g2 As Graphics
     Dim GraphicWidth, GraphicHeight, TramoTop, TramoHeight, TramoWidth, CargaTop, CargaQNum, CargaPNum As Integer
     Dim M1, M2, MA, MB As Decimal
-    Dim Rect1, Rect2, Rect3, Rect4 As RectangleF
+    Dim Rect1 As New RectangleF(0, 0, 38, 41), Rect2 As New RectangleF(0, 0, 38, 82)
+    Dim Rect3 As New RectangleF(38, 0, 50, 41), Rect4 As New RectangleF(38, 0, 50, 41)
 
     Sub DrawMe()
         Dim o As Boolean

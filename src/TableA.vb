@@ -158,9 +158,6 @@ Public Class TableA
         End If
 
         For x = 1 To Tramos - 1 Step 2
-            ' A nonzero Decimal counts as True, so a support whose two end moments already cancel
-            ' gets no cell in the first round.
-            If Mn(x * 2) + Mn(x * 2 + 1) Then
                 Dim TB As New TableAB
                 TB.Left = n2 + (x - 1) * 120
                 TB.Top = n1
@@ -179,7 +176,6 @@ Public Class TableA
                 MI(x - 1) = FormatNumber(TB.v(1) / 2, 3)
                 MI(x) = FormatNumber(TB.v(2) / 2, 3)
                 Me.Controls.Add(TB)
-            End If
         Next
 
         ' With two spans and neither flag there is one support, so one pass finishes. The height
@@ -207,7 +203,6 @@ Public Class TableA
         ' Supports are balanced in two interleaved passes, odd then even, because neighbouring
         ' supports share an MI slot: support x reads MI(x-1) and MI(x).
         For x = 2 To Tramos - 1 Step 2
-            If MI(x - 1) + MI(x) + Mn(x * 2) + Mn(x * 2 + 1) Then
                 Dim TC As New TableAC
                 TC.Top = n1
                 TC.Left = n2 + (x - 1) * 120
@@ -223,7 +218,6 @@ Public Class TableA
                 MI(x) = FormatNumber(TC.v(2) / 2, 3)
                 Me.Controls.Add(TC)
 
-            End If
         Next
 
         If VDerecho = True Then

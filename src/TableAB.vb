@@ -6,14 +6,14 @@ Public Class TableAB
 
     Inherits System.Windows.Forms.UserControl
 
-    Public v() As Decimal
+    Public v(4) As Decimal
     Private g As Graphics
 
-    Private Rect1 As RectangleF
-    Private Rect2 As RectangleF
-    Private Rect3 As RectangleF
-    Private Rect4 As RectangleF
-    Private Rect5 As RectangleF
+    Private Rect1 As New RectangleF(30, 0, 60, 21)
+    Private Rect2 As New RectangleF(0, 21, 60, 21)
+    Private Rect3 As New RectangleF(60, 21, 60, 21)
+    Private Rect4 As New RectangleF(0, 42, 60, 21)
+    Private Rect5 As New RectangleF(60, 42, 60, 21)
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 

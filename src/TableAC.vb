@@ -5,16 +5,16 @@ Public Class TableAC
 
     Inherits System.Windows.Forms.UserControl
 
-    Public v() As Decimal
+    Public v(6) As Decimal
     Private g As Graphics
 
-    Private Rect1 As RectangleF
-    Private Rect2 As RectangleF
-    Private Rect3 As RectangleF
-    Private Rect4 As RectangleF
-    Private Rect5 As RectangleF
-    Private Rect6 As RectangleF
-    Private Rect7 As RectangleF
+    Private Rect1 As New RectangleF(0, 0, 60, 42)
+    Private Rect2 As New RectangleF(60, 0, 60, 42)
+    Private Rect3 As New RectangleF(30, 42, 60, 21)
+    Private Rect4 As New RectangleF(0, 63, 60, 21)
+    Private Rect5 As New RectangleF(60, 63, 60, 21)
+    Private Rect6 As New RectangleF(0, 84, 60, 21)
+    Private Rect7 As New RectangleF(60, 84, 60, 21)
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 

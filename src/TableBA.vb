@@ -13,10 +13,10 @@ Public Class TableBA
 
     Private g As Graphics
 
-    Private Rect1 As RectangleF
-    Private Rect2 As RectangleF
-    Private Rect3 As RectangleF
-    Private Rect4 As RectangleF
+    Private Rect1 As New RectangleF(0, 0, 50, 40)
+    Private Rect2 As New RectangleF(200, 0, 50, 40)
+    Private Rect3 As New RectangleF(50, 0, 150, 20)
+    Private Rect4 As New RectangleF(50, 20, 150, 20)
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 

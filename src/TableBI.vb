@@ -10,8 +10,8 @@ Public Class TableBI
 
     Private g As Graphics
 
-    Private Rect1 As RectangleF
-    Private Rect2 As RectangleF
+    Private Rect1 As New RectangleF(100, 0, 50, 40)
+    Private Rect2 As New RectangleF(0, 0, 100, 40)
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 

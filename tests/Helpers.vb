@@ -7,6 +7,9 @@ Public MustInherit Class FormTest
     Protected ReadOnly f As Form1
 
     Protected Sub New()
+        ' Each test starts as a freshly started program, whose cantilevers are off.
+        VIzquierdo = False
+        VDerecho = False
         LoadApplicationSettings()
         f = New Form1
         f.Show()
@@ -86,5 +89,33 @@ Public MustInherit Class FormTest
             Next
         Next
     End Function
+
+    ''' <summary>Edits the selected load's value box as a user does: click, type, Enter.</summary>
+    Protected Sub Edit(box As TextBox, value As String)
+        Raise(f, "MixedControls2_Enter", box)
+        box.Text = ""
+        Type(box, value & vbCr, AddressOf f.MixedControls2_KeyPress)
+    End Sub
+
+    ''' <summary>Presses Siguiente, runs check on the results window once it is up, then presses Atras.</summary>
+    Protected Sub Results(check As Action(Of Form2))
+        Dim failure As Exception = Nothing
+        Dim look As EventHandler = Nothing
+        look = Sub(s, e)
+                   RemoveHandler Application.Idle, look
+                   Try
+                       check(FormResultados)
+                   Catch ex As Exception
+                       failure = ex
+                   End Try
+                   FormResultados.BtnAtras.PerformClick()
+               End Sub
+        Dim crash As Threading.ThreadExceptionEventHandler = Sub(s, e) failure = If(failure, e.Exception)
+        AddHandler Application.ThreadException, crash
+        AddHandler Application.Idle, look
+        f.Button5.PerformClick()
+        RemoveHandler Application.ThreadException, crash
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
 
 End Class
