@@ -161,6 +161,8 @@ Public Class Form2
         Dim V, n, n3 As Integer
         Dim vr As Decimal
         n1 = 21
+        ' The overhang totals are set below only with two or more spans, and Form3 reads them
+        ' with one span too.
         R(0) = 0 : R(21) = 0
 
         If VIzquierdo = B And Tramos > 1 Then
