@@ -125,10 +125,10 @@ Public Class BeamEditorTests
         AddLoad(0)
         AddLoad(1)
         Dim first As Item = CType(f.Tabla1.Pt1.Controls(0), Item)
-        Press(first)
+        Mouse(first)
         Assert.Same(first, SelItem)
         Assert.Equal(HighlightColor, first.BackColor)
-        Press(f.Tabla1.Pt0)
+        Mouse(f.Tabla1.Pt0)
         Assert.Same(f.Tabla1.Pt0, SelTramo)
         Assert.Equal(0, f.ListBox1.SelectedIndex)
         Assert.Equal(WindowColor, first.BackColor)
@@ -141,7 +141,7 @@ Public Class BeamEditorTests
         Dim load As Item = SelItem
         Raise(f, "MixedControls2_MouseMove", f.TextBox5, New MouseEventArgs(MouseButtons.None, 0, 1, 1, 0))
         Assert.Equal(BorderStyle.FixedSingle, f.TextBox5.BorderStyle)
-        GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(load, {New MouseEventArgs(MouseButtons.None, 0, 1, 1, 0)})
+        Mouse(load, "Move")
         Assert.Equal(BorderStyle.None, f.TextBox5.BorderStyle)
         Raise(f, "MixedControls2_Enter", f.TextBox4)
         Assert.Equal("2", f.TextBox4.Text)
@@ -151,13 +151,9 @@ Public Class BeamEditorTests
         Type(f.TextBox4, vbCr, AddressOf f.MixedControls2_KeyPress)
         Assert.Equal(0.003D, load.vValue)
         Assert.Equal("0,003 t/m", f.TextBox4.Text)
-        Raise(f, "MixedControls2_Enter", f.TextBox5)
-        f.TextBox5.Text = "9"
-        Type(f.TextBox5, vbCr, AddressOf f.MixedControls2_KeyPress)
+        Edit(f.TextBox5, "9")
         Assert.Equal({4.99D, 0.01D}, {load.aValue, load.bValue})
-        Raise(f, "MixedControls2_Enter", f.TextBox6)
-        f.TextBox6.Text = ""
-        Type(f.TextBox6, vbCr, AddressOf f.MixedControls2_KeyPress)
+        Edit(f.TextBox6, "")
         Assert.Equal({4.99D, 0.01D}, {load.aValue, load.bValue})
         Raise(f, "MixedControls2_Enter", f.TextBox5)
         Type(f.TextBox5, "7" & Chr(27), AddressOf f.MixedControls2_KeyPress)
@@ -244,12 +240,6 @@ Public Class BeamEditorTests
         Assert.Equal(saved, Beam())
         Assert.Equal("CrossMaker - puente", f.Text)
     End Sub
-
-    Private Shared Function NewFolder() As String
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(folder)
-        Return folder
-    End Function
 
     ''' <summary>Lengths, cantilevers and loads of the beam in the main window, as text.</summary>
     Private Function Beam() As String

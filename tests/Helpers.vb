@@ -24,10 +24,16 @@ Public MustInherit Class FormTest
         target.GetType().GetMethod(handler, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {If(sender, target), If(e, EventArgs.Empty)})
     End Sub
 
-    ''' <summary>Presses the mouse on a control, which raises its MouseDown event.</summary>
-    Protected Shared Sub Press(c As Control)
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+    ''' <summary>Presses (Down) or moves (Move) the mouse on a control, which raises its MouseDown or MouseMove event.</summary>
+    Protected Shared Sub Mouse(c As Control, Optional what As String = "Down")
+        GetType(Control).GetMethod("OnMouse" & what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
     End Sub
+
+    Protected Shared Function NewFolder() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(folder)
+        Return folder
+    End Function
 
     ''' <summary>Types into a box through its KeyPress handler, as the text box itself would.</summary>
     Protected Sub Type(box As TextBox, keys As String, handler As Action(Of Object, KeyPressEventArgs))

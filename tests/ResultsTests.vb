@@ -148,8 +148,7 @@ Public Class ResultsTests
 
     <Fact>
     Public Sub GuardarComoSavesBothDiagrams()
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        IO.Directory.CreateDirectory(folder)
+        Dim folder As String = NewFolder()
         PointLoadBeam()
         Results(Sub(w)
                     AnswerFileDialog(IO.Path.Combine(folder, "diag"))
