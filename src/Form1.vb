@@ -127,8 +127,10 @@ Public Class Form1
         '  da su valor a la variable
         If sender Is Me.TextBox2 Then
             Lo(0) = CDec(Me.TextBox2.Text)
+            SelectTramo(0)
         ElseIf sender Is Me.TextBox3 Then
             Lo(11) = CDec(Me.TextBox3.Text)
+            SelectTramo(11)
         Else
             'Un ListBox no genera eventos LostFocus y TextChanged
             '  Cambio de valor. Se da la nueva selección de la tabla
@@ -180,7 +182,7 @@ Public Class Form1
             Next x
             Lo(10) = 1  ' por si acaso
             ' Contamos los objetos del tramo a borrar
-            For Each x1 As Item In SelTramo.Controls
+            For Each x1 As Item In Tabla1.Controls.Item(Index + 1).Controls
                 ' Item names are a letter followed by a number that runs on across spans. y2
                 ' counts the deleted span's Q items and y1 counts all its other items, so later
                 ' names can close the gap.
@@ -190,7 +192,7 @@ Public Class Form1
             ' With Index 9 the tenth span is the one deleted, and there is no later span to pull
             ' down.
             If Index < 9 Then
-                SelTramo.Controls.Clear()
+                Tabla1.Controls.Item(Index + 1).Controls.Clear()
                 ' Cambiamos el nombre de los infinitivos
                 For x = Index + 1 To Tramos - 1
                     SelectedTramo = Tabla1.Controls.Item(x)

@@ -27,7 +27,7 @@ Public Class Form3
                 TextBox1.AppendText("M" & Chr(I + 64) & "(-) = " & MnF(I - 2) & vbCrLf)
             Next
             If VDerecho Then
-                TextBox1.AppendText("M" & Chr(Tramos + 65) & "(-) = " & Mn(21) & vbCrLf)
+                TextBox1.AppendText("M" & Chr(Tramos + 65) & "(-) = " & -Mn(21) & vbCrLf)
             Else
                 TextBox1.AppendText("M" & Chr(Tramos + 65) & "(-) = 0" & vbCrLf)
             End If

@@ -35,7 +35,7 @@ Module GraphicA
         For i = 1 To Tramos + 1
             g.DrawLine(BluePen, P(i) - 4, t1 + 27 + 4, P(i) + 4, t1 + 27 - 4)
             g.DrawLine(BluePen, P(i), t1 + 27 - 21, P(i), t1 + 27 + 6)
-            Addpointlines(i, i + 1)
+            If i <= Tramos Then Addpointlines(i, i + 1)
         Next
 
         If VDerecho = sis Then

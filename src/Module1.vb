@@ -279,7 +279,7 @@ Module Module1
                     SelItem.cValue = t - SelItem.aValue - SelItem.bValue
                 Else
                     ' When c is edited, b is held at 0.01 and a takes the remainder.
-                    If SelItem.cValue + 0.03 > t Then
+                    If SelItem.bValue + SelItem.cValue + 0.03 > t Then
                         SelItem.bValue = 0.01D
                         SelItem.cValue = t - 0.02
                     End If

@@ -83,6 +83,16 @@ Public Class BeamEditorTests
     End Sub
 
     <Fact>
+    Public Sub DeletingASpanWhileACantileverIsSelectedKeepsTheCantileversLoads()
+        Open("1P11a0,5t4P11a1t5Q22t3P01")
+        f.ListBox1.SelectedIndex = 1
+        Mouse(f.Tabla1.Pti)
+        f.Button6.PerformClick()
+        Assert.Equal("P3", Names(2))
+        Assert.Equal("1P11a0,5t4P11a1t3P01", Saved())
+    End Sub
+
+    <Fact>
     Public Sub CantileversShowTheirGroupsAndTakeTheirLengths()
         f.CheckBox1.Checked = True
         Assert.True(f.TextBox2.Enabled And f.Tabla1.Pti.Visible)
@@ -97,6 +107,16 @@ Public Class BeamEditorTests
         Assert.False(f.TextBox2.Enabled Or f.Tabla1.Pti.Visible)
         Assert.Equal(0, f.Tabla1.Pti.Controls.Count)
         Assert.Same(f.Tabla1.Pt0, SelTramo)
+    End Sub
+
+    <Fact>
+    Public Sub ACantileverLengthKeepsThatCantileversLoadsInside()
+        Open("2P11a1,5t4v3P11a2,5")
+        f.TextBox2.Text = ""
+        Type(f.TextBox2, "1" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        f.TextBox3.Text = ""
+        Type(f.TextBox3, "1.2" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Assert.Equal("1,00P11a0,99t4v1,20P11a1,20", Saved())
     End Sub
 
     <Fact>
@@ -158,6 +178,9 @@ Public Class BeamEditorTests
         Raise(f, "MixedControls2_Enter", f.TextBox5)
         Type(f.TextBox5, "7" & Chr(27), AddressOf f.MixedControls2_KeyPress)
         Assert.Equal(4.99D, load.aValue)
+        AddLoad(4)
+        Edit(f.TextBox7, "4")
+        Assert.Equal({0.01D, 0.01D, 4.98D}, {SelItem.aValue, SelItem.bValue, SelItem.cValue})
     End Sub
 
     <Fact>

@@ -96,6 +96,22 @@ Public MustInherit Class FormTest
         Next
     End Function
 
+    ''' <summary>Opens a beam file holding text with Abrir.</summary>
+    Protected Sub Open(text As String)
+        Dim file As String = IO.Path.Combine(NewFolder(), "viga.txt")
+        IO.File.WriteAllText(file, text)
+        AnswerFileDialog(file)
+        f.Button3.PerformClick()
+    End Sub
+
+    ''' <summary>Saves the beam with Guardar and gives back the file's text.</summary>
+    Protected Function Saved() As String
+        Dim file As String = IO.Path.Combine(NewFolder(), "viga.txt")
+        AnswerFileDialog(file)
+        f.Button4.PerformClick()
+        Return IO.File.ReadAllText(file)
+    End Function
+
     ''' <summary>Edits the selected load's value box as a user does: click, type, Enter.</summary>
     Protected Sub Edit(box As TextBox, value As String)
         Raise(f, "MixedControls2_Enter", box)

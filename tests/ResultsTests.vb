@@ -82,6 +82,7 @@ Public Class ResultsTests
         Results(Sub(w)
                     Assert.Equal(10 + 237 - 10 + 227 + 107, w.PictureBox1.Image.Width)
                     Assert.Equal(Color.Red.ToArgb(), CType(w.PictureBox1.Image, Bitmap).GetPixel(86, 333).ToArgb())
+                    Assert.Equal(0, Ink(w.PictureBox1.Image, 446, 461, 390, 408))
                     w.TextBox1.Text = ""
                     Type(w.TextBox1, "0.5" & vbCr, Sub(s, e) Raise(w, "MixedControls_KeyPress", s, e))
                     Assert.Equal("0,50", w.TextBox1.Text)
@@ -96,15 +97,8 @@ Public Class ResultsTests
         PointLoadBeam()
         Results(Sub(w)
                     Assert.Equal({-8.889D, 0D}, {Mn(2), Mn(3)})
-                    Dim chart As Bitmap = CType(w.PictureBox2.Image, Bitmap)
-                    Assert.Equal((21 + 41 + 25 + 8) + (21 + 25 + 8), chart.Height)
-                    Dim ink As Integer = 0
-                    For x As Integer = 8 To 30
-                        For y As Integer = 33 To 50
-                            If chart.GetPixel(x, y).A > 0 And chart.GetPixel(x, y).R < 100 Then ink += 1
-                        Next
-                    Next
-                    Assert.True(ink > 5, "no load name in the name column")
+                    Assert.Equal((21 + 41 + 25 + 8) + (21 + 25 + 8), w.PictureBox2.Image.Height)
+                    Assert.True(Ink(w.PictureBox2.Image, 8, 30, 33, 50) > 5, "no load name in the name column")
                 End Sub)
     End Sub
 
@@ -123,7 +117,15 @@ Public Class ResultsTests
     <Fact>
     Public Sub ResumenListsMomentsAndReactionsOfTheBeamJustCalculated()
         CantileverBeam()
-        Results(Sub(w) Assert.Equal(2D, R(21)))
+        Dim moments As String = ""
+        Results(Sub(w)
+                    Assert.Equal(2D, R(21))
+                    w.BtnResumen.PerformClick()
+                    Dim s As Form3 = Application.OpenForms.OfType(Of Form3)().Single()
+                    moments = s.TextBox1.Text
+                    s.Close()
+                End Sub)
+        Assert.StartsWith("MA(-) = -2,000" & vbCrLf & "MB(-) = 0,750" & vbCrLf & "MC(-) = -1,000" & vbCrLf, moments)
         f.Button2.PerformClick()
         SetSpans(1, 4D)
         f.CheckBox1.Checked = True
@@ -145,6 +147,16 @@ Public Class ResultsTests
         Assert.Equal(summary, copied)
         Assert.False(open)
     End Sub
+
+    ''' <summary>Dark or coloured pixels of a diagram between columns x1 to x2 and rows y1 to y2.</summary>
+    Private Shared Function Ink(image As Image, x1 As Integer, x2 As Integer, y1 As Integer, y2 As Integer) As Integer
+        Dim bm As Bitmap = CType(image, Bitmap)
+        For x As Integer = x1 To x2
+            For y As Integer = y1 To y2
+                If bm.GetPixel(x, y).A > 0 And bm.GetPixel(x, y).R < 100 Then Ink += 1
+            Next
+        Next
+    End Function
 
     <Fact>
     Public Sub GuardarComoSavesBothDiagrams()
