@@ -14,7 +14,7 @@ Public Class DividerLine
     ''' Draws one line along the top edge, stopping 2 px short of the right edge.
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
-        g = Me.CreateGraphics
+        g = pe.Graphics
         g.DrawLine(ControlDarkPen, 0, 0, Me.Width - 2, 0)
     End Sub
 

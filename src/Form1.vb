@@ -180,7 +180,7 @@ Public Class Form1
             For x = Index + 1 To Tramos - 1
                 Lo(x) = Lo(x + 1)
             Next x
-            Lo(10) = 1  ' por si acaso
+            Lo(Tramos) = 1  ' por si acaso
             ' Contamos los objetos del tramo a borrar
             For Each x1 As Item In Tabla1.Controls.Item(Index + 1).Controls
                 ' Item names are a letter followed by a number that runs on across spans. y2
@@ -512,20 +512,23 @@ Public Class Form1
             ' Si se abre correctamente el archivo...
             If OpenFileDialog1.ShowDialog = DialogResult.OK Then
                 Dim iStream As Stream = OpenFileDialog1.OpenFile()
-                If Not (iStream Is Nothing) Then
-                    SettingsStream = New StreamReader(iStream)
-                    'Limpiar la estructura del programa
-                    Button2_Click(sender, e)
-                    'Cargar el fichero:
-                    Cargar(SettingsStream.ReadToEnd)
-                    ComboBox1_SelectedIndexChanged(sender, e)
-                    CheckBox1_CheckedChanged(sender, e)
-                    CheckBox2_CheckedChanged(sender, e)
-                    'Poner nombre al titulo del form
-                    Nombre(OpenFileDialog1)
-                    SettingsStream.Close()
-                End If
-                iStream.Close()
+                Try
+                    If Not (iStream Is Nothing) Then
+                        SettingsStream = New StreamReader(iStream)
+                        'Limpiar la estructura del programa
+                        Button2_Click(sender, e)
+                        'Cargar el fichero:
+                        Cargar(SettingsStream.ReadToEnd)
+                        ComboBox1_SelectedIndexChanged(sender, e)
+                        CheckBox1_CheckedChanged(sender, e)
+                        CheckBox2_CheckedChanged(sender, e)
+                        'Poner nombre al titulo del form
+                        Nombre(OpenFileDialog1)
+                        SettingsStream.Close()
+                    End If
+                Finally
+                    iStream.Close()
+                End Try
                 Path = OpenFileDialog1.FileName
             Else
                 ' On cancel Path is empty, so the settings file is not rewritten.

@@ -900,7 +900,7 @@ Sig2:
             Dim IF1 As System.Drawing.Imaging.ImageFormat
 
             Select Case SaveFileDialog.FilterIndex
-                Case 1
+                Case 1, 6
                     IF1 = System.Drawing.Imaging.ImageFormat.Bmp
                 Case 2
                     IF1 = System.Drawing.Imaging.ImageFormat.Png
@@ -924,6 +924,7 @@ Sig2:
             G.FillRectangle(WhiteBrush, New RectangleF(0, 0, B.Width, B.Height))
             G.DrawImage(PictureBox1.Image, 0, 0)
             B.Save(SA & "_1." & IF1.ToString(), IF1)
+            G.Dispose() : B.Dispose()
 
             If Tramos > 1 Then
 
@@ -934,6 +935,7 @@ Sig2:
                 ' each side.
                 G.DrawImage(PictureBox2.Image, 6, 0)
                 B.Save(SA & "_2." & IF1.ToString(), IF1)
+                G.Dispose() : B.Dispose()
 
             End If
 

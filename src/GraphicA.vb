@@ -113,6 +113,7 @@ Module GraphicA
             End Select
             g.DrawString(Chr(j + 64), Font2, BlackBrush, P(j) + k, t3)
         Next
+        g.Dispose() : ImgApoyo.Dispose()
         FormResultados.PictureBox1.Image = bm
 
     End Sub

@@ -53,6 +53,7 @@ Module GraphicB
             DrawTramo(11)
         End If
 
+        g.Dispose()
         ' Unused background turns transparent so the form shows through.
         b.MakeTransparent(WhiteColor)
         FormResultados.PictureBox2.Image = b
@@ -326,6 +327,7 @@ Module GraphicB
         End If
 
         g2.DrawImage(bb, 0, CargaTop) : CargaTop = CargaTop + 41
+        g.Dispose() : bb.Dispose()
     End Sub
 
     Private Sub DrawCarga2(ByVal b As Boolean, ByVal n As Integer, ByVal s1 As String, ByVal s2 As String)
@@ -358,6 +360,7 @@ Module GraphicB
         g.DrawString(M2 & " tm", Font2, BlackBrush, New RectangleF(TramoWidth - 50, 41, 50, 41), Format)
         MB = MB + M2 : M2 = 0
         g2.DrawImage(bb, 0, CargaTop) : CargaTop = CargaTop + 82
+        g.Dispose() : bb.Dispose()
     End Sub
 
     Private Sub SetTramoWidth(ByVal t As Integer)

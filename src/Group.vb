@@ -17,7 +17,7 @@ Public Class Group
     ''' left of the divider at x = 58.
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
-        g = Me.CreateGraphics
+        g = pe.Graphics
         x = Me.Height - 1
         g.DrawLine(ControlPen, 0, x, 305, x)
         g.DrawLine(ControlPen, 58, 0, 58, x)

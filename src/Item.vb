@@ -21,7 +21,7 @@ Public Class Item
     Dim Point1, Point2 As Integer
 
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
-        g = Me.CreateGraphics
+        g = pe.Graphics
         g.DrawLine(ControlPen, 0, 49, 305, 49)
         g.DrawLine(ControlPen, 43, 0, 43, 49)
         g.DrawLine(ControlPen, 97, 0, 97, 49)

@@ -270,7 +270,7 @@ Module Module1
                             SelItem.aValue = t - 0.02
                             SelItem.bValue = 0.01D
                         End If
-                    Else
+                    ElseIf e Is TextBoxHS3 Then
                         If SelItem.aValue + SelItem.bValue + 0.03 > t Then
                             SelItem.aValue = 0.01D
                             SelItem.bValue = t - 0.02
@@ -306,7 +306,7 @@ Module Module1
             End If
         End If
         If e Is TextBoxHS2 Or e Is TextBoxHS3 Or e Is TextBoxHS4 Then
-            If n = 0 Then n = 0.01D
+            If n < 0.01 Then n = 0.01D
             n = CDec(FormatNumber(n, 2))
         ElseIf e Is TextBoxHS1 Then
             If n < 0.003 Then n = 0.003D

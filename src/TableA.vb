@@ -10,7 +10,7 @@ Public Class TableA
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
 
         Dim Vi As Boolean = True
-        g = Me.CreateGraphics
+        g = pe.Graphics
         g.DrawString("K", Font1, BlackBrush, 13, 24)
         g.DrawString("%", Font1, BlackBrush, 11, 45)
         g.DrawString("Mep", Font1, BlackBrush, 5, 67)

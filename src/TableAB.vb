@@ -17,7 +17,7 @@ Public Class TableAB
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
-        g = Me.CreateGraphics
+        g = pe.Graphics
 
         g.DrawLine(BlackPen, 0, 0, 120, 0) 'Línea horizontal superior
 

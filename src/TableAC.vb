@@ -18,7 +18,7 @@ Public Class TableAC
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
-        g = Me.CreateGraphics
+        g = pe.Graphics
 
         g.DrawLine(BlackPen, 60, 0, 60, 42) 'Línea vertical superior
 

@@ -17,7 +17,7 @@ Public Class TableAD
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
-        g = Me.CreateGraphics
+        g = pe.Graphics
 
         g.DrawLine(BlackPen, 60, 0, 60, 63) 'Línea vertical superior
 

@@ -20,7 +20,7 @@ Public Class TableB
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
         Dim z As Boolean = True
-        g = Me.CreateGraphics
+        g = pe.Graphics
 
         Dim t1 As Integer
         Dim t2 As Integer

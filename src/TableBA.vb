@@ -20,7 +20,7 @@ Public Class TableBA
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
-        g = Me.CreateGraphics
+        g = pe.Graphics
 
         ' The black line stays 7 pixels clear of the gray verticals at 50 and 200.
         g.DrawLine(BlackPen, 57, 20, 193, 20) 'Línea horizontal superior

@@ -15,7 +15,7 @@ Public Class TableBD
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
-        g = Me.CreateGraphics
+        g = pe.Graphics
 
         g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea iak
 

@@ -148,6 +148,7 @@ Public Class BeamEditorTests
         Mouse(first)
         Assert.Same(first, SelItem)
         Assert.Equal(HighlightColor, first.BackColor)
+        EachPaints(first, f.Tabla1.Pt1, f.DividerLine1)
         Mouse(f.Tabla1.Pt0)
         Assert.Same(f.Tabla1.Pt0, SelTramo)
         Assert.Equal(0, f.ListBox1.SelectedIndex)
@@ -181,6 +182,9 @@ Public Class BeamEditorTests
         AddLoad(4)
         Edit(f.TextBox7, "4")
         Assert.Equal({0.01D, 0.01D, 4.98D}, {SelItem.aValue, SelItem.bValue, SelItem.cValue})
+        Edit(f.TextBox5, "9")
+        Edit(f.TextBox4, "3")
+        Assert.Equal({4.98D, 0.01D, 0.01D, 3D}, {SelItem.aValue, SelItem.bValue, SelItem.cValue, SelItem.vValue})
     End Sub
 
     <Fact>

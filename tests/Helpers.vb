@@ -29,6 +29,23 @@ Public MustInherit Class FormTest
         GetType(Control).GetMethod("OnMouse" & what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
     End Sub
 
+    ''' <summary>Asserts that each control draws something when its OnPaint is handed the graphics of a blank bitmap.</summary>
+    Protected Shared Sub EachPaints(ParamArray controls() As Control)
+        For Each c As Control In controls
+            Dim bm As New Bitmap(c.Width, c.Height)
+            Using g As Graphics = Graphics.FromImage(bm)
+                c.GetType().GetMethod("OnPaint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New PaintEventArgs(g, c.ClientRectangle)})
+            End Using
+            Dim drawn As Boolean = False
+            For x As Integer = 0 To bm.Width - 1
+                For y As Integer = 0 To bm.Height - 1
+                    drawn = drawn Or bm.GetPixel(x, y).A > 0
+                Next
+            Next
+            Assert.True(drawn, c.GetType().Name & " painted nothing on its paint graphics")
+        Next
+    End Sub
+
     Protected Shared Function NewFolder() As String
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(folder)
@@ -69,8 +86,8 @@ Public MustInherit Class FormTest
         Return Trim(s)
     End Function
 
-    ''' <summary>Answers the next file dialog with a full path, as a user typing it and pressing Enter.</summary>
-    Protected Shared Sub AnswerFileDialog(path As String)
+    ''' <summary>Answers the next file dialog with a full path, as a user typing it, picking the file type filter if one is given, and pressing Enter.</summary>
+    Protected Shared Sub AnswerFileDialog(path As String, Optional filter As String = Nothing)
         Dim answer As EventHandler = Nothing
         answer = Sub(s, e)
                      For Each d As Form In Application.OpenForms
@@ -78,6 +95,7 @@ Public MustInherit Class FormTest
                              RemoveHandler Application.Idle, answer
                              For Each c As Control In AllControls(d)
                                  If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = path
+                                 If filter IsNot Nothing AndAlso TypeOf c Is ComboBox AndAlso CType(c, ComboBox).Items.Contains(filter) Then CType(c, ComboBox).SelectedItem = filter
                              Next
                              d.AcceptButton.PerformClick()
                              Exit For

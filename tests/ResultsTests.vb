@@ -60,6 +60,7 @@ Public Class ResultsTests
         Results(Sub(w)
                     Assert.InRange(MnF(0), -5.01D, -4.99D)
                     Assert.InRange(MnF(1), -5.01D, -4.99D)
+                    EachPaints(Tables(w))
                     Assert.Equal({4D, 11D, 11D, 4D}, {Math.Round(R(1), 1), Math.Round(R(11) + R(2), 1), Math.Round(R(12) + R(3), 1), Math.Round(R(13), 1)})
                 End Sub)
     End Sub
@@ -111,6 +112,7 @@ Public Class ResultsTests
                     Assert.InRange(R(0) + R(1), 2.68D, 2.695D)
                     Assert.InRange(R(11) + R(2), -1.135D, -1.115D)
                     Assert.InRange(R(12) + R(21), 2.43D, 2.445D)
+                    EachPaints(Tables(w))
                 End Sub)
     End Sub
 
@@ -148,6 +150,11 @@ Public Class ResultsTests
         Assert.False(open)
     End Sub
 
+    ''' <summary>The divider line, the distribution and reaction tables and each of their cells.</summary>
+    Private Shared Function Tables(w As Form2) As Control()
+        Return New Control() {w.DividerLine1, w.tA, w.tB}.Concat(w.tA.Controls.Cast(Of Control)).Concat(w.tB.Controls.Cast(Of Control)).ToArray()
+    End Function
+
     ''' <summary>Dark or coloured pixels of a diagram between columns x1 to x2 and rows y1 to y2.</summary>
     Private Shared Function Ink(image As Image, x1 As Integer, x2 As Integer, y1 As Integer, y2 As Integer) As Integer
         Dim bm As Bitmap = CType(image, Bitmap)
@@ -167,6 +174,11 @@ Public Class ResultsTests
                     w.Button2.PerformClick()
                     Assert.Equal(w.PictureBox1.Image.Size, Image.FromFile(IO.Path.Combine(folder, "diag_1.Bmp")).Size)
                     Assert.Equal(w.PictureBox2.Width + 12, Image.FromFile(IO.Path.Combine(folder, "diag_2.Bmp")).Width)
+                    ' Emptied, because Mono's dialog makes thumbnails of the images it lists and fails if it closes first.
+                    IO.Directory.Delete(folder, True) : IO.Directory.CreateDirectory(folder)
+                    AnswerFileDialog(IO.Path.Combine(folder, "todos"), "Todos los archivos (*.*)")
+                    w.Button2.PerformClick()
+                    Assert.Equal(w.PictureBox1.Image.Size, Image.FromFile(IO.Path.Combine(folder, "todos_1.Bmp")).Size)
                 End Sub)
         Assert.Equal(folder & IO.Path.DirectorySeparatorChar, IO.File.ReadAllLines(SettingsFile)(1))
     End Sub
