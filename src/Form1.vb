@@ -447,6 +447,7 @@ Public Class Form1
         FormResultados.WindowState = Me.WindowState
         ' ShowDialog blocks until Form2 closes, and only then is the cursor restored.
         FormResultados.ShowDialog()
+        FormResultados.Dispose()
         Me.Cursor = Cursors.Default
     End Sub
 

@@ -294,6 +294,7 @@ Module GraphicB
         g2.DrawLine(BlackPen, 38, TramoHeight - 1, TramoWidth, TramoHeight - 1)
         g2.DrawRectangle(BlackPen, 0, 20, TramoWidth - 1, TramoHeight - 21 - 25)
         g.DrawImage(b, 0, TramoTop) : TramoTop = TramoTop + TramoHeight + 8
+        g2.Dispose() : b.Dispose()
     End Sub
 
     Private Sub DrawCarga1(ByVal b As Boolean, ByVal n As Integer, ByVal s As String)
