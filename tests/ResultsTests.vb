@@ -174,13 +174,15 @@ Public Class ResultsTests
                     w.Button2.PerformClick()
                     Assert.Equal(w.PictureBox1.Image.Size, Image.FromFile(IO.Path.Combine(folder, "diag_1.Bmp")).Size)
                     Assert.Equal(w.PictureBox2.Width + 12, Image.FromFile(IO.Path.Combine(folder, "diag_2.Bmp")).Width)
-                    ' Emptied, because Mono's dialog makes thumbnails of the images it lists and fails if it closes first.
+                    ' Mono's file dialog makes thumbnails of the images it lists and fails or hangs if it closes first, so no
+                    ' later dialog may open where images lie.
                     IO.Directory.Delete(folder, True) : IO.Directory.CreateDirectory(folder)
                     AnswerFileDialog(IO.Path.Combine(folder, "todos"), "Todos los archivos (*.*)")
                     w.Button2.PerformClick()
                     Assert.Equal(w.PictureBox1.Image.Size, Image.FromFile(IO.Path.Combine(folder, "todos_1.Bmp")).Size)
                 End Sub)
         Assert.Equal(folder & IO.Path.DirectorySeparatorChar, IO.File.ReadAllLines(SettingsFile)(1))
+        IO.Directory.Delete(folder, True) : IO.Directory.CreateDirectory(folder)
     End Sub
 
 End Class
