@@ -317,12 +317,11 @@ Public Class Form1
     ''' <param name="sender">Objeto invocador</param>
     ''' <param name="e">Parámetros relativos al evento</param>
     Private Sub ToolBar2_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar2.ButtonClick
-        Const Tabcorta As Boolean = True
         LeaveTextBoxHS()  '  da valores a los Hs
         ' If ToolBar1 button 0 is pushed, ToolBar2 is 252 wide and its buttons give 2..5.
         ' Otherwise it is narrowed to 126 and its buttons give 0..1.
         x = Me.ToolBar2.Buttons.IndexOf(e.Button)
-        If Me.ToolBar1.Buttons.Item(0).Pushed = Tabcorta Then x += 2
+        If Me.ToolBar1.Buttons.Item(0).Pushed = True Then x += 2
         Tabla1.AddItem(x)
     End Sub
 
@@ -362,13 +361,12 @@ Public Class Form1
     ''' <param name="sender">Objeto invocador</param>
     ''' <param name="e">Parámetros relativos al evento</param>
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
-        Const x1 As Boolean = True
         LeaveTextBoxHS()  '  da valores a los Hs
         VIzquierdo = Me.CheckBox1.Checked
         Me.TextBox2.Enabled = VIzquierdo  '  activa el control
         ' The span to select is the left cantilever (0) when it is on, or the first span when it
         ' is off.
-        If VIzquierdo = x1 Then
+        If VIzquierdo = True Then
             Me.TextBox2.Text = Lo(0)
             x = 0
         Else
@@ -384,11 +382,10 @@ Public Class Form1
     ''' <param name="sender">Objeto invocador</param>
     ''' <param name="e">Parámetros relativos al evento</param>
     Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
-        Const x1 As Boolean = True
         LeaveTextBoxHS()  '  da valores a los Hs
         VDerecho = Me.CheckBox2.Checked
         Me.TextBox3.Enabled = VDerecho
-        If VDerecho = x1 Then
+        If VDerecho = True Then
             Me.TextBox3.Text = Lo(11)
             x = 11
         Else

@@ -156,8 +156,6 @@ Public Class Form2
     End Sub
     Private Sub SetR()
 
-        Dim B As Boolean = True
-
         Dim V, n, n3 As Integer
         Dim vr As Decimal
         n1 = 21
@@ -165,7 +163,7 @@ Public Class Form2
         ' with one span too.
         R(0) = 0 : R(21) = 0
 
-        If VIzquierdo = B And Tramos > 1 Then
+        If VIzquierdo = True And Tramos > 1 Then
 
             ' n is the width of the left overhang column. It stays 0 otherwise, so the span
             ' columns start at the left edge.
@@ -238,7 +236,7 @@ Public Class Form2
 
         Next
 
-        If VDerecho = B And Tramos > 1 Then
+        If VDerecho = True And Tramos > 1 Then
 
             n1 = 21
             n2 = n + (Tramos * 250)
@@ -276,7 +274,7 @@ Public Class Form2
 
         End If
 
-        If Tramos = 1 And VIzquierdo = B Then
+        If Tramos = 1 And VIzquierdo = True Then
 
             ' This block carries on the single span's totals and does not reset n1, so these rows
             ' stack under the span's own rows rather than forming a separate column.
@@ -316,7 +314,7 @@ Public Class Form2
 
         End If
 
-        If Tramos = 1 And VDerecho = B Then
+        If Tramos = 1 And VDerecho = True Then
 
             RA = R(1)
             RB = R(11)
@@ -365,7 +363,7 @@ Public Class Form2
                 ' The row sits below the tallest load column.
                 TabB.Top = tB.Height
 
-                If VIzquierdo = B Then
+                If VIzquierdo = True Then
                     n1 = 150
                 Else
                     n1 = 0
@@ -382,7 +380,7 @@ Public Class Form2
                 Select Case n2
                     Case 1
 
-                        If VIzquierdo = B Then
+                        If VIzquierdo = True Then
 
                             TabB.Text1 = -Mn(0) & " tm" & "  -  " & -MnF(0) & " tm"
                             vr = FormatNumber((MnF(0) - Mn(0)) / Lo(n2), 3)
@@ -403,7 +401,7 @@ Public Class Form2
                     ' match the same span.
                     Case Tramos
 
-                        If VDerecho = B Then
+                        If VDerecho = True Then
                             TabB.Text1 = -MnF(n2 - 2) & " tm" & "  -  " & Mn(21) & " tm"
                             vr = FormatNumber((Mn(21) + MnF(n2 - 2)) / Lo(n2), 3)
                             TabB.RA = -vr

@@ -14,7 +14,6 @@ Module GraphicA
         Dim nP, nQ As Integer
         Dim txtP, txtQ As String
         Dim j, k As Integer
-        Dim sis As Boolean = True
 
         ' Escale must run first because it sets P, t1–t3 and the bitmap size used below.
         Escale()
@@ -26,7 +25,7 @@ Module GraphicA
         g.DrawLine(BlackPen, P(0), t1, P(12), t1)
         g.DrawLine(BluePen, P(0), t1 + 27, P(12), t1 + 27)
 
-        If VIzquierdo = sis Then
+        If VIzquierdo = True Then
             g.DrawLine(BluePen, P(0) - 4, t1 + 27 + 4, P(0) + 4, t1 + 27 - 4)
             g.DrawLine(BluePen, P(0), t1 + 27 - 21, P(0), t1 + 27 + 6)
             Addpointlines(0, 1)
@@ -38,7 +37,7 @@ Module GraphicA
             If i <= Tramos Then Addpointlines(i, i + 1)
         Next
 
-        If VDerecho = sis Then
+        If VDerecho = True Then
             g.DrawLine(BluePen, P(12) - 4, t1 + 27 + 4, P(12) + 4, t1 + 27 - 4)
             g.DrawLine(BluePen, P(12), t1 + 27 - 21, P(12), t1 + 27 + 6)
             Addpointlines(Tramos + 1, 12)
@@ -177,7 +176,6 @@ Module GraphicA
 
     Public Sub Escale()
         Dim i, j As Integer
-        Dim sis As Boolean = True
         Dim mt As Decimal
         P(0) = 10
 
@@ -215,7 +213,7 @@ Module GraphicA
         t2 = t1 - 2
         t3 = t1 - 18
 
-        If VIzquierdo = sis Then
+        If VIzquierdo = True Then
             P(1) = P(0) + Lo(0) * EscL
         Else
             P(1) = P(0)
@@ -226,7 +224,7 @@ Module GraphicA
             P(i + 1) = P(i) + Lo(i) * EscL
         Next
 
-        If VDerecho = sis Then
+        If VDerecho = True Then
             P(12) = P(Tramos + 1) + Lo(11) * EscL
         Else
             P(12) = P(Tramos + 1)

@@ -6,14 +6,12 @@ Module GraphicB
     Dim Rect3 As New RectangleF(38, 0, 50, 41), Rect4 As New RectangleF(38, 0, 50, 41)
 
     Sub DrawMe()
-        Dim o As Boolean
         Dim i As Integer
         Dim b As Object
 
-        o = True
         ' P and Q numbers are reset once per chart, so numbering continues across spans.
         GraphicWidth = 0 : GraphicHeight = 0 : TramoTop = 0 : CargaPNum = 0 : CargaQNum = 0
-        If VIzquierdo = o Then
+        If VIzquierdo = True Then
             SetTramoHeight(0)
             GraphicHeight = TramoHeight + 8
             SetTramoWidth(0)
@@ -30,7 +28,7 @@ Module GraphicB
                 GraphicWidth = TramoWidth
             End If
         Next
-        If VDerecho = o Then
+        If VDerecho = True Then
             ' Index 11 is reserved for the right cantilever, whatever the span count.
             SetTramoHeight(11)
             GraphicHeight = GraphicHeight + TramoHeight + 8
@@ -43,13 +41,13 @@ Module GraphicB
         ' the chart.
         b = New Bitmap(GraphicWidth, GraphicHeight) : g = Graphics.FromImage(b)
 
-        If VIzquierdo = o Then
+        If VIzquierdo = True Then
             DrawTramo(0)
         End If
         For i = 1 To Tramos
             DrawTramo(i)
         Next
-        If VDerecho = o Then
+        If VDerecho = True Then
             DrawTramo(11)
         End If
 

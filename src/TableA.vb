@@ -9,7 +9,6 @@ Public Class TableA
     Dim t1(9), t2(8), MI(10) As Decimal
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
 
-        Dim Vi As Boolean = True
         g = pe.Graphics
         g.DrawString("K", Font1, BlackBrush, 13, 24)
         g.DrawString("%", Font1, BlackBrush, 11, 45)
@@ -115,7 +114,6 @@ Public Class TableA
 
     Private Sub TableA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim aaa As Boolean = True
         Dim v As Decimal
         FormatD.Alignment = StringAlignment.Far
         FormatD.LineAlignment = StringAlignment.Center
@@ -244,9 +242,9 @@ Public Class TableA
         Dim Loop1 As Boolean = True
         Dim lmac As Decimal
         n1 = 102
-        ' aaa is always True, so the loop runs until a round sets Loop1 back to True nowhere. Only
-        ' the end cells and the even-support pass can set it.
-        Do While Loop1 = aaa
+        ' The loop ends after a round in which neither the end cells nor the even-support pass set
+        ' Loop1.
+        Do While Loop1
             n1 = n1 + 65
 
             For x = 1 To Tramos - 1 Step 2

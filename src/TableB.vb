@@ -19,7 +19,6 @@ Public Class TableB
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
 
-        Dim z As Boolean = True
         g = pe.Graphics
 
         Dim t1 As Integer
@@ -49,7 +48,7 @@ Public Class TableB
         g.DrawRectangle(BlackPen, 0, 20, Me.Width - 1, Me.Height - 21)
 
         ' A left overhang shifts every span 150 pixels right. Otherwise t1 stays 0.
-        If VIzquierdo = z And Tramos > 1 Then
+        If VIzquierdo = True And Tramos > 1 Then
             t1 = 150 : n1 = 143
             g.DrawLine(BlackPen, 80, Me.Height - 26 - t2, 80, Me.Height)
             Rect1 = New RectangleF(80, Me.Height - 26 - t2, 70, 25)
@@ -109,7 +108,7 @@ Public Class TableB
             g.DrawString(R(x + 10) + R(x + 1) & " t", Font2, BlackBrush, Rect1, Format)
         Next x
 
-        If VDerecho = z And Tramos > 1 Then
+        If VDerecho = True And Tramos > 1 Then
             n1 = t1 + (Tramos * 250) - 7
             g.DrawLine(BlackPen, n1 + 77, Me.Height - 26 - t2, n1 + 77, Me.Height)
             Rect1 = New RectangleF(n1 + 7, Me.Height - 26 - t2, 70, 25)
