@@ -298,7 +298,6 @@ Public Class Form1
                 ' Item(0) is taken every time because Add moves the control to TramoPrev, which
                 ' removes it from TramoSelectedTabla.
                 For y = 0 To TramoSelectedTabla.Controls.Count - 1
-                    xx = New Item()
                     xx = TramoSelectedTabla.Controls.Item(0)
                     TramoPrev.Controls.Add(xx)
                 Next y

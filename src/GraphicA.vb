@@ -9,8 +9,8 @@ Module GraphicA
 
     Public Sub DrawMe()
         Dim ImgApoyo As Bitmap
-        Dim i, f As Integer
-        Dim P1, P2, P3, P4 As Integer
+        Dim i As Integer
+        Dim P1, P2 As Integer
         Dim nP, nQ As Integer
         Dim txtP, txtQ As String
         Dim j, k As Integer

@@ -59,7 +59,7 @@ Module GraphicB
 
     Private Sub DrawTramo(ByVal t As Integer)
         Dim b As Object
-        Dim i, j, c, MedX As Integer
+        Dim j, c, MedX As Integer
         Dim S1, S2 As String
         Dim SL(3) As String
 
@@ -203,20 +203,17 @@ Module GraphicB
                 If Tr(t).i3.v > 0 Then
                     M1 = (Tr(t).i3.v * ((Tr(t).i3.a * (Lo(t) + (Lo(t) - Tr(t).i3.a))) ^ 2)) / 8 / Lo(t) ^ 2
                     DrawCarga1(True, 21, Tr(t).i3.v & " t/m  .  ( " & Tr(t).i3.a & " m  .  ( " & Lo(t) & " m + " & Lo(t) - Tr(t).i3.a & " m ) )2" & vbNewLine & "/  ( 8  .  (" & Lo(t) & " m)2 )")
-                    If i < 93 Then i = 93
                 End If
                 c = Tr(t).i4.GetUpperBound(0)
                 If c > 0 Then
                     For j = 1 To c
                         M1 = (Tr(t).i4(j).v * ((((Tr(t).i4(j).b * (2 * Lo(t) - Tr(t).i4(j).b)) ^ 2) - ((Tr(t).i4(j).a * (2 * Lo(t) - Tr(t).i4(j).a)) ^ 2)))) / 8 / Lo(t) ^ 2
                         DrawCarga1(True, 19, Tr(t).i4(j).v & " t/m  .  ( ( ( " & Tr(t).i4(j).a & " m + " & Tr(t).i4(j).b - Tr(t).i4(j).a & " m )  .  ( " & Lo(t) & " m + " & Lo(t) - Tr(t).i4(j).b & " m ) )2  -  ( " & Tr(t).i4(j).a & " m  .  ( " & Lo(t) & " m + " & Tr(t).i4(j).b - Tr(t).i4(j).a & " m + " & Lo(t) - Tr(t).i4(j).b & " m ) )2 )" & vbNewLine & "/  ( 8  .  (" & Lo(t) & " m)2 )")
-                        If i < 238 Then i = 238
                     Next
                 End If
                 If Tr(t).i5.v > 0 Then
                     M1 = (Tr(t).i5.v * (((((Lo(t) - Tr(t).i5.a) ^ 2) * ((2 * (Lo(t) ^ 2)) - ((Lo(t) - Tr(t).i5.a) ^ 2))))) / 8) / (Lo(t) ^ 2)
                     DrawCarga1(True, 17, Tr(t).i5.v & " t/m  .  (" & Lo(t) - Tr(t).i5.a & " m)2  .  ( 2 . (" & Lo(t) & " m)2 - (" & Lo(t) - Tr(t).i5.a & " m)2 )" & vbNewLine & "/  ( 8  .  (" & Lo(t) & " m)2 )")
-                    If i < 115 Then i = 115
                 End If
             End If
             ' The right-end slot is left unset because this span's outer end takes no moment.

@@ -1,6 +1,6 @@
 Public Class TableA
     Inherits System.Windows.Forms.UserControl
-    Dim n, n1, n2, n3, n4 As Integer
+    Dim n, n1, n2 As Integer
     Dim g As Graphics
     ''' <summary>
     ''' t1(9) limits Tramos to 10 spans. Mn(21) holds the right end moment, so Mn(Tramos*2) must
@@ -114,7 +114,6 @@ Public Class TableA
 
     Private Sub TableA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim v As Decimal
         FormatD.Alignment = StringAlignment.Far
         FormatD.LineAlignment = StringAlignment.Center
         FormatI.Alignment = StringAlignment.Near
