@@ -983,7 +983,7 @@ Sig2:
 #Region " BtnResumen_Click "
 
     Private Sub BtnResumen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnResumen.Click
-        Dim F As Object = New Form3
+        Dim F As New Form3
         F.Show()
     End Sub
 

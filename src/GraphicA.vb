@@ -130,7 +130,7 @@ Module GraphicA
         g.DrawString("Q" & nQ, Font2, GreenBrush2, P1 + 5, P2 + 5)
     End Sub
 
-    Private Sub Addpointlines(ByVal i As Object, ByVal f As Object)
+    Private Sub Addpointlines(ByVal i As Integer, ByVal f As Integer)
         Dim RecF As RectangleF
         Dim k As Integer
         Dim punto As Decimal

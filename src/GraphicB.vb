@@ -7,7 +7,7 @@ Module GraphicB
 
     Sub DrawMe()
         Dim i As Integer
-        Dim b As Object
+        Dim b As Bitmap
 
         ' P and Q numbers are reset once per chart, so numbering continues across spans.
         GraphicWidth = 0 : GraphicHeight = 0 : TramoTop = 0 : CargaPNum = 0 : CargaQNum = 0
@@ -58,7 +58,7 @@ Module GraphicB
     End Sub
 
     Private Sub DrawTramo(ByVal t As Integer)
-        Dim b As Object
+        Dim b As Bitmap
         Dim j, c, MedX As Integer
         Dim S1, S2 As String
         Dim SL(3) As String
@@ -293,7 +293,7 @@ Module GraphicB
     End Sub
 
     Private Sub DrawCarga1(ByVal b As Boolean, ByVal n As Integer, ByVal s As String)
-        Dim bb As Object
+        Dim bb As Bitmap
         Dim g As Graphics
 
         bb = New Bitmap(GraphicWidth, 41) : g = Graphics.FromImage(bb)
@@ -327,7 +327,7 @@ Module GraphicB
     End Sub
 
     Private Sub DrawCarga2(ByVal b As Boolean, ByVal n As Integer, ByVal s1 As String, ByVal s2 As String)
-        Dim bb As Object
+        Dim bb As Bitmap
         Dim g As Graphics
 
         bb = New Bitmap(GraphicWidth, 82) : g = Graphics.FromImage(bb)

@@ -49,7 +49,7 @@ Public Class Item
         Brush2 = WhiteBrush
         ' The highlighted image sits 6 places after the normal one in ImageList3. For example,
         ' type 2 uses image 2 normally and image 8 when selected.
-        Img1 = Form1.DefInstance.ImageList3.Images(CInt(CargaIndex + 6))
+        Img1 = Form1.DefInstance.ImageList3.Images(CargaIndex + 6)
     End Sub
 
     Sub DeselectMe()

@@ -165,7 +165,7 @@ Module Module1
             HideTextBoxSelection()
         End If
     End Sub
-    Public Sub ShowSelection(ByVal e As Object)
+    Public Sub ShowSelection(ByVal e As TextBox)
         e.BackColor = Color.White
         e.ForeColor = Color.Black
         e.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
@@ -178,7 +178,7 @@ Module Module1
             e.Left = 125
             e.Width = 48
         End If
-        If e Is TextBoxHS4 Then e.top = 30
+        If e Is TextBoxHS4 Then e.Top = 30
         Select Case SelItem.CargaIndex
             Case 1, 3, 5
                 If e Is TextBoxHS2 Then
@@ -194,7 +194,7 @@ Module Module1
                 End If
         End Select
     End Sub
-    Public Sub HideSelection(ByVal e As Object)
+    Public Sub HideSelection(ByVal e As TextBox)
         e.BackColor = SystemColors.Highlight
         e.ForeColor = Color.White
         e.BorderStyle = System.Windows.Forms.BorderStyle.None
@@ -206,7 +206,7 @@ Module Module1
             e.Left = 127
             e.Width = 46
         End If
-        If e Is TextBoxHS4 Then e.top = 33
+        If e Is TextBoxHS4 Then e.Top = 33
         Select Case SelItem.CargaIndex
             Case 1, 3, 5
                 If e Is TextBoxHS2 Then
@@ -317,13 +317,13 @@ Module Module1
         End If
         e.Text = CStr(n)
     End Sub
-    Public Sub Nombre(ByVal e As Object)
+    Public Sub Nombre(ByVal e As FileDialog)
         Dim t As String
         Dim n As String
         Dim i As Integer
         ' Drops a 4-character extension and walks back to the last directory separator, so FileName
         ' must be a full path.
-        t = Left(CStr(e.FileName), Len(e.FileName) - 4)
+        t = Left(e.FileName, Len(e.FileName) - 4)
         i = Len(t) - 1
         n = ""
         While CStr(t.Chars(i)) <> IO.Path.DirectorySeparatorChar
