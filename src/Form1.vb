@@ -78,7 +78,7 @@ Public Class Form1
         End If
     End Sub
 
-    Public Sub mixedcontrols1_KeyPress(ByVal sender As Object, _
+    Public Sub MixedControls1_KeyPress(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.KeyPressEventArgs) _
         Handles TextBox1.KeyPress, TextBox2.KeyPress, TextBox3.KeyPress
         ' Captura y comprueba si el Evento que mandó la traducción desde
@@ -348,7 +348,7 @@ Public Class Form1
         Me.CheckBox1.Checked = False
         Me.CheckBox2.Checked = False
         ' el redibujado se da automático al desmarcar los CheckBox
-        ' Cargas puntuales por defecto
+        ' Cargas repartidas por defecto
         Me.Change_ToolBar1ButtonPushed(False)
         ' Change Title
         Me.Text = "CrossMaker - Nuevo 1"
@@ -405,26 +405,24 @@ Public Class Form1
     Private Sub ToolBar1_ButtonClick(ByVal sender As System.Object, _
         ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
 
-        ' True when any button other than the first was clicked. CInt then gives -1 and reaches
-        ' Case Else.
-        Dim x As Boolean = (Me.ToolBar1.Buttons.IndexOf(e.Button) <> 0)
-        Change_ToolBar1ButtonPushed(x)
+        ' True when any button other than the first (Repartida) was clicked.
+        Change_ToolBar1ButtonPushed(Me.ToolBar1.Buttons.IndexOf(e.Button) <> 0)
     End Sub
 
     ''' <summary>Cambia el estado del boton presionado del ToolBar1</summary>
-    ''' <param name="Index">Valor Booleano (normal, resultado de una comparación)</param>
+    ''' <param name="Concentrada">True si se pulsa el botón de cargas concentradas</param>
     ''' <remarks>Deja el Widht del Toolbar de Cargas Puntuales en 126. La anchura del
     ''' de Repartidas viene dado por el Diseñador</remarks>
-    Private Sub Change_ToolBar1ButtonPushed(ByVal Index As Boolean)
+    Private Sub Change_ToolBar1ButtonPushed(ByVal Concentrada As Boolean)
         LeaveTextBoxHS()  '  da valores a los Hs
-        Select Case CInt(Index)  ' es acerca del primer boton
-            Case 0
+        Select Case Concentrada  ' es acerca del primer boton
+            Case False
                 ToolBar1.Buttons(0).Pushed = True
                 ToolBar1.Buttons(1).Pushed = False
                 Me.ToolBar2.Width = 252
                 ToolBar2.Buttons(0).ImageIndex = 2
                 ToolBar2.Buttons(1).ImageIndex = 3
-            Case Else  '  True: Integer de 32 bits con bits a 1 en todas sus posiciones binarias
+            Case Else  '  True: cargas concentradas
                 ToolBar1.Buttons(0).Pushed = False
                 ToolBar1.Buttons(1).Pushed = True
                 Me.ToolBar2.Width = 126
@@ -511,17 +509,17 @@ Public Class Form1
                 Dim iStream As Stream = OpenFileDialog1.OpenFile()
                 Try
                     If Not (iStream Is Nothing) Then
-                        SettingsStream = New StreamReader(iStream)
+                        Dim BeamReader As New StreamReader(iStream)
                         'Limpiar la estructura del programa
                         Button2_Click(sender, e)
                         'Cargar el fichero:
-                        Cargar(SettingsStream.ReadToEnd)
+                        Cargar(BeamReader.ReadToEnd)
                         ComboBox1_SelectedIndexChanged(sender, e)
                         CheckBox1_CheckedChanged(sender, e)
                         CheckBox2_CheckedChanged(sender, e)
                         'Poner nombre al titulo del form
                         Nombre(OpenFileDialog1)
-                        SettingsStream.Close()
+                        BeamReader.Close()
                     End If
                 Finally
                     iStream.Close()
@@ -546,48 +544,47 @@ Public Class Form1
             End With
             If SaveFileDialog1.ShowDialog = DialogResult.OK Then
                 Dim iStream As Stream = SaveFileDialog1.OpenFile()
-                ' From here Path holds the text being built for the file.
-                Path = ""
+                ' BeamText collects the beam in the format that Cargar reads.
+                Dim BeamText As String = ""
                 If Not (iStream Is Nothing) Then
-                    ' Code to write the chosen file here
-                    Dim Stream As New StreamWriter(iStream)
+                    Dim BeamWriter As New StreamWriter(iStream)
                     ' If the voladizo izquierdo is active
                     If Me.TextBox2.Enabled = True Then
-                        Path = Lo(0)
+                        BeamText = Lo(0)
                         ' si es así, Volcamos sus datos:
                         For Each sitem As Item In Tabla1.Pti.Controls
                             Dim x As Integer = sitem.CargaIndex
-                            Path = Path & sitem.Name.Chars(0) & CStr(x) & sitem.vValue
-                            If x <> 0 And x <> 2 Then Path = Path & "a" & sitem.aValue
-                            If x = 4 Then Path = Path & "b" & sitem.bValue
+                            BeamText = BeamText & sitem.Name.Chars(0) & CStr(x) & sitem.vValue
+                            If x <> 0 And x <> 2 Then BeamText = BeamText & "a" & sitem.aValue
+                            If x = 4 Then BeamText = BeamText & "b" & sitem.bValue
                         Next sitem
                     End If
                     ' SelectedIndex is Tramos - 1, so this loop covers every span.
                     For t As Integer = 0 To Me.ComboBox1.SelectedIndex
-                        Path = Path & "t" & Lo(t + 1)
+                        BeamText = BeamText & "t" & Lo(t + 1)
                         For Each sitem As Item In Tabla1.Controls(t + 1).Controls
                             Dim xx As Integer = sitem.CargaIndex
-                            Path = Path & sitem.Name.Chars(0) & CStr(xx) & sitem.vValue
-                            If xx <> 0 And xx <> 2 Then Path = Path & "a" & sitem.aValue
-                            If xx = 4 Then Path = Path & "b" & sitem.bValue
+                            BeamText = BeamText & sitem.Name.Chars(0) & CStr(xx) & sitem.vValue
+                            If xx <> 0 And xx <> 2 Then BeamText = BeamText & "a" & sitem.aValue
+                            If xx = 4 Then BeamText = BeamText & "b" & sitem.bValue
                         Next sitem
                     Next t
                     ' If the voladizo derecho is active
                     If Me.TextBox3.Enabled = True Then
-                        Path = Path & "v" & Lo(11)
+                        BeamText = BeamText & "v" & Lo(11)
                         ' si es así, Volcamos sus datos:
                         For Each sitem As Item In Tabla1.Ptd.Controls
                             Dim x As Integer = sitem.CargaIndex
-                            Path = Path & sitem.Name.Chars(0) & CStr(x) & sitem.vValue
-                            If x <> 0 And x <> 2 Then Path = Path & "a" & sitem.aValue
-                            If x = 4 Then Path = Path & "b" & sitem.bValue
+                            BeamText = BeamText & sitem.Name.Chars(0) & CStr(x) & sitem.vValue
+                            If x <> 0 And x <> 2 Then BeamText = BeamText & "a" & sitem.aValue
+                            If x = 4 Then BeamText = BeamText & "b" & sitem.bValue
                         Next sitem
                     End If
                     ' Vuelca el contenido en el fichero
                     Try
-                        Stream.Write(Path)
+                        BeamWriter.Write(BeamText)
                     Finally
-                        Stream.Close()
+                        BeamWriter.Close()
                     End Try
                     'Se pone el nombre al fichero en el título del form
                     Nombre(SaveFileDialog1)
@@ -606,13 +603,13 @@ Public Class Form1
                 Path = Microsoft.VisualBasic.Left(Path, Len(Path) - 1)
                 sep = Microsoft.VisualBasic.Right(Path, 1)
             End While
-            Dim SaveSettingsFile2 As New StreamWriter(SettingsFile)
+            Dim SettingsWriter As New StreamWriter(SettingsFile)
             Try
                 ' The two lines are written with CRLF between them to match the two ReadLine calls
                 ' above.
-                SaveSettingsFile2.Write(Path + Chr(13) + Chr(10) + SaveName)
+                SettingsWriter.Write(Path & vbCrLf & SaveName)
             Finally
-                SaveSettingsFile2.Close()
+                SettingsWriter.Close()
             End Try
         End If
     End Sub

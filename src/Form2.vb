@@ -833,7 +833,7 @@ Sig2:
 
         If e.KeyChar = Chr(13) Then
             e.Handled = True
-            mixedcontrols_Leave(sender, e)
+            MixedControls_Leave(sender, e)
             BtnAtras.Focus()
             Exit Sub
         End If
@@ -859,9 +859,9 @@ Sig2:
 
 #End Region
 
-#Region " mixedcontrols_Leave "
+#Region " MixedControls_Leave "
 
-    Private Sub mixedcontrols_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox2.Leave, TextBox1.Leave
+    Private Sub MixedControls_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox2.Leave, TextBox1.Leave
 
         Redondear(sender)
         Escale()

@@ -21,7 +21,7 @@ Public Class BeamEditorTests
         Raise(f, "ListBox1_KeyDown", f.ListBox1, New KeyEventArgs(Keys.Enter))
         Assert.Equal("1 = .....", f.ListBox1.Items(0))
         f.TextBox1.Text = ""
-        Type(f.TextBox1, "1.5" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Type(f.TextBox1, "1.5" & vbCr, AddressOf f.MixedControls1_KeyPress)
         Assert.Equal(1.5D, Lo(1))
         Assert.Equal("1 =  1,50 m.", f.ListBox1.Items(0))
         Assert.Equal(1.5D, load.aValue + load.bValue)
@@ -32,8 +32,8 @@ Public Class BeamEditorTests
     Public Sub EscapeRestoresTheLength()
         SetSpans(1, 3D)
         Raise(f, "ListBox1_DoubleClick")
-        Type(f.TextBox1, "7", AddressOf f.mixedcontrols1_KeyPress)
-        Type(f.TextBox1, Chr(27), AddressOf f.mixedcontrols1_KeyPress)
+        Type(f.TextBox1, "7", AddressOf f.MixedControls1_KeyPress)
+        Type(f.TextBox1, Chr(27), AddressOf f.MixedControls1_KeyPress)
         Raise(f, "MixedControls1_Leave", f.TextBox1)
         Assert.Equal(3D, Lo(1))
         Assert.Equal("1 =  3,00 m.", f.ListBox1.Items(0))
@@ -98,7 +98,7 @@ Public Class BeamEditorTests
         Assert.True(f.TextBox2.Enabled And f.Tabla1.Pti.Visible)
         Assert.Same(f.Tabla1.Pti, SelTramo)
         f.TextBox2.Text = ""
-        Type(f.TextBox2, "1.25" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Type(f.TextBox2, "1.25" & vbCr, AddressOf f.MixedControls1_KeyPress)
         Assert.Equal(1.25D, Lo(0))
         AddLoad(0)
         f.CheckBox2.Checked = True
@@ -113,9 +113,9 @@ Public Class BeamEditorTests
     Public Sub ACantileverLengthKeepsThatCantileversLoadsInside()
         Open("2P11a1,5t4v3P11a2,5")
         f.TextBox2.Text = ""
-        Type(f.TextBox2, "1" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Type(f.TextBox2, "1" & vbCr, AddressOf f.MixedControls1_KeyPress)
         f.TextBox3.Text = ""
-        Type(f.TextBox3, "1.2" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Type(f.TextBox3, "1.2" & vbCr, AddressOf f.MixedControls1_KeyPress)
         Assert.Equal("1,00P11a0,99t4v1,20P11a1,20", Saved())
     End Sub
 

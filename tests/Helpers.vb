@@ -67,7 +67,7 @@ Public MustInherit Class FormTest
             f.ListBox1.SelectedIndex = i
             Raise(f, "ListBox1_DoubleClick")
             f.TextBox1.Text = ""
-            Type(f.TextBox1, CStr(lengths(i)) & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+            Type(f.TextBox1, CStr(lengths(i)) & vbCr, AddressOf f.MixedControls1_KeyPress)
         Next
     End Sub
 

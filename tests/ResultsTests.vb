@@ -70,7 +70,7 @@ Public Class ResultsTests
         SetSpans(2, 4D, 4D)
         f.CheckBox1.Checked = True
         f.TextBox2.Text = ""
-        Type(f.TextBox2, "2" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Type(f.TextBox2, "2" & vbCr, AddressOf f.MixedControls1_KeyPress)
         AddLoad(2)
         Edit(f.TextBox4, "1")
         f.CheckBox2.Checked = True
@@ -132,7 +132,7 @@ Public Class ResultsTests
         SetSpans(1, 4D)
         f.CheckBox1.Checked = True
         f.TextBox2.Text = ""
-        Type(f.TextBox2, "2" & vbCr, AddressOf f.mixedcontrols1_KeyPress)
+        Type(f.TextBox2, "2" & vbCr, AddressOf f.MixedControls1_KeyPress)
         AddLoad(2)
         Edit(f.TextBox4, "1")
         Dim summary As String = "", copied As String = "", open As Boolean = True
