@@ -122,7 +122,7 @@ Public Class Form1
 
     Private Sub MixedControls1_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         TextBox3.Leave, TextBox2.Leave, TextBox1.Leave
-        ' redondea a 8 cifras el valor de la caja
+        ' redondea a 2 decimales el valor de la caja
         Redondear(sender)
         '  da su valor a la variable
         If sender Is Me.TextBox2 Then
@@ -141,7 +141,7 @@ Public Class Form1
             Me.ListBox1.Items.Item(x) = CStr(x + 1) & " =  " & Lo(x + 1) & " m."
         End If
         '  Importante: la caja de texto lee el foco en el ListBox (sender es el 
-        ' Listbox1, y no el Listbox en selección, puesto que no genera enteticos
+        ' Listbox1, y no el Listbox en selección, puesto que no genera
         ' eventos Focus
         Me.ListBox1.Focus()
         '  Antes de cambiar los valores de la tabla, para no perder datos:
@@ -193,7 +193,7 @@ Public Class Form1
             ' down.
             If Index < 9 Then
                 Tabla1.Controls.Item(Index + 1).Controls.Clear()
-                ' Cambiamos el nombre de los infinitivos
+                ' Cambiamos el nombre de los items
                 For x = Index + 1 To Tramos - 1
                     SelectedTramo = Tabla1.Controls.Item(x)
                     PrevTramo = Tabla1.Controls.Item(x + 1)
@@ -223,7 +223,7 @@ Public Class Form1
             ' The right cantilever's items come after the last span in the numbering, so they are
             ' shifted by the same counts. The left cantilever comes first and keeps its numbers.
             If VDerecho = True Then
-                For Each x2 In Tabla1.Ptd.Controls  '  cambio de infinitivo para cargas vert.
+                For Each x2 In Tabla1.Ptd.Controls  '  cambio de nombre para cargas vert.
                     y3 = CInt(Microsoft.VisualBasic.Right(x2.Name, Len(x2.Name) - 1))
                     Select Case x2.Name.Chars(0)
                         Case "Q"
@@ -655,7 +655,7 @@ Public Class Form1
         End If
     End Sub
 
-    ''' <summary>Muestra la letra cuyo estado TextBox2 enche en ese momento</summary>
+    ''' <summary>Resalta la caja de texto que tiene el ratón encima</summary>
     ''' <param name="sender">Objeto invocador</param>
     ''' <param name="e">Parámetros relativos al evento</param>
     Private Sub MixedControls2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
@@ -666,7 +666,7 @@ Public Class Form1
         End If
     End Sub
 
-    ''' <summary>Oculta la letra cuyo estado TextBox2 enche en ese momento</summary>
+    ''' <summary>Quita el resalte de la caja de texto que deja el ratón</summary>
     ''' <param name="sender">Objeto invocador</param>
     ''' <param name="e">Parámetros relativos al evento</param>
     Private Sub MixedControls2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox7.MouseLeave, _

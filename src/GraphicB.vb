@@ -68,7 +68,7 @@ Module GraphicB
         ' Rows start below the 21-pixel label strip. MA and MB collect only this span's totals.
         CargaTop = 21 : MA = 0 : MB = 0
 
-        '---- M I N G U N ----
+        '---- M O M E N T O S ----
         If t = 0 Then                                                                   'Tramo 0 - Primer tramo (izquierdo)
             c = Tr(0).i1.GetUpperBound(0)
             If c > 0 Then
@@ -104,7 +104,7 @@ Module GraphicB
             ' The left cantilever only loads its right support, whose moment goes to slot 0.
             Mn(0) = -MB
         End If
-        '-- Tramo 1 - Segundo tramo (tram neucliad - al costat esquerre)
+        '-- Tramo 1 - Segundo tramo (tram inicial - al costat esquerre)
         If t = 1 And VIzquierdo = False Then
             c = Tr(1).i1.GetUpperBound(0)
             If c > 0 Then
@@ -253,7 +253,7 @@ Module GraphicB
             Mn(21) = MA
         End If
 
-        '---- E T I Q U E Ï A ----
+        '---- E T I Q U E T E S ----
         If t = 0 Then
             g2.DrawString("-MA", Font2, BlackBrush, TramoWidth - 24, 2)
         ElseIf t = 11 Then

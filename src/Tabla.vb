@@ -168,7 +168,7 @@ Partial Public Class Tabla
         SelTramo.Controls.Add(Nuevo)
 
         'Renombra los elementos siguientes del mismo tipo
-        'All other prevs of the same type must be renamed
+        'All later loads of the same type must be renamed
         For x = SelTramo.TabIndex + 1 To 11
             For Each Prev In Controls.Item(x).Controls
                 If Prev.Name.Chars(0) = prevName Then
@@ -181,7 +181,7 @@ Partial Public Class Tabla
         Next
 
         'Si el nombre es de una carga distribuida, pasa las puntuales detrás de ella
-        'if its a Prev then reorder it
+        'if it is a Q load then put the P loads behind it
 
         If prevName = "Q" Then
 

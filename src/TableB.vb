@@ -62,7 +62,7 @@ Public Class TableB
             n1 = 0
         End If
 
-        'RReacción izquierda
+        'Reacción izquierda
         g.DrawString("RA", Font2, BlackBrush, n1, 2)
 
         ' The loops overwrite n1, so RA must be drawn first. Supports sit at t1, t1 + 250 and so

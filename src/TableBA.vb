@@ -25,7 +25,7 @@ Public Class TableBA
         ' The black line stays 7 pixels clear of the gray verticals at 50 and 200.
         g.DrawLine(BlackPen, 57, 20, 193, 20) 'Línea horizontal superior
 
-        g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea iak
+        g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea del borde izquierdo
 
         g.DrawLine(GrayPen, 50, 0, 50, 40) 'Línea vertical izquierda
         g.DrawLine(GrayPen, 200, 0, 200, 40) 'Línea vertical derecha

@@ -17,7 +17,7 @@ Public Class TableBD
 
         g = pe.Graphics
 
-        g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea iak
+        g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea del borde izquierdo
 
         g.DrawLine(GrayPen, 50, 0, 50, 40) 'Línea vertical izquierda
 

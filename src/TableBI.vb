@@ -17,7 +17,7 @@ Public Class TableBI
 
         g = pe.Graphics
 
-        g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea iak
+        g.DrawLine(BlackPen, 0, 0, 0, 40) 'Línea del borde izquierdo
 
         g.DrawLine(GrayPen, 100, 0, 100, 40) 'Línea vertical izquierda
 
