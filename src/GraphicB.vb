@@ -61,7 +61,6 @@ Module GraphicB
         Dim b As Bitmap
         Dim j, c, MedX As Integer
         Dim S1, S2 As String
-        Dim SL(3) As String
 
         SetTramoWidth(t) : SetTramoHeight(t)
         b = New Bitmap(TramoWidth, TramoHeight) : g2 = Graphics.FromImage(b)
@@ -150,8 +149,8 @@ Module GraphicB
                     M1 = (Tr(t).i1(j).v * Tr(t).i1(j).a * ((Lo(t) - Tr(t).i1(j).a) ^ 2)) / (Lo(t) ^ 2)
                     M2 = (Tr(t).i1(j).v * (Lo(t) - Tr(t).i1(j).a) * (Tr(t).i1(j).a ^ 2)) / (Lo(t) ^ 2)
                     S1 = Tr(t).i1(j).v & " t  .  " & Tr(t).i1(j).a & " m  .  (" & Lo(t) - Tr(t).i1(j).a & " m)2" & vbNewLine & "/  (" & Lo(t) & " m)2"
-                    SL(0) = Tr(t).i1(j).v & " t  .  " & Lo(t) - Tr(t).i1(j).a & " m  .  (" & Tr(t).i1(j).a
-                    DrawCarga2(False, 12, S1, SL(0) & " m)2" & vbNewLine & "/  (" & Lo(t) & " m)2")
+                    S2 = Tr(t).i1(j).v & " t  .  " & Lo(t) - Tr(t).i1(j).a & " m  .  (" & Tr(t).i1(j).a
+                    DrawCarga2(False, 12, S1, S2 & " m)2" & vbNewLine & "/  (" & Lo(t) & " m)2")
                 Next
             End If
             If Tr(t).i2.v > 0 Then
